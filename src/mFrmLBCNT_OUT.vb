@@ -227,7 +227,7 @@ Public Class mFrmLBCNT_OUT
 
         ' インプットモードの時（マスター選択からの場合）
         If mintInMaster = 0 Then
-            mintInMaster = 4                    ' 運行カレンダーマスタ
+            mintInMaster = 26                   ' ラベルコントロールマスター
             mintInMode = 1                      ' 一覧表示
             mintInKaisya = 1                    ' 会社コード
             ' The array has 51 elements (0–50). Index 0 is left False here, which in
