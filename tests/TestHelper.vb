@@ -34,6 +34,19 @@ Public Module modTestHelper
         Process.Start("bash", "-c ""sleep 0.8; xdotool " & strArgs & """")
     End Sub
 
+    ' 画面の処理を続けながら条件を待つ（最大 10 秒、その後 0.3 秒）
+    Public Sub subWaitFor(ByVal objCond As Func(Of Boolean))
+        Dim datEnd As Date = Now.AddSeconds(10)
+        Do Until objCond() OrElse Now > datEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        datEnd = Now.AddMilliseconds(300)
+        Do While Now < datEnd
+            Application.DoEvents()
+        Loop
+    End Sub
+
     Public Function fncFind(Of T As Control)(ByVal objForm As Form, ByVal strName As String) As T
         Return CType(objForm.Controls.Find(strName, True)(0), T)
     End Function
@@ -82,9 +95,12 @@ Public Module modTestHelper
     End Class
 
     ' 画面を起動し（objSetup：表示前の呼出し元の設定）、表示後に objSteps を実行して閉じる
-    Public Function fncRun(ByVal objSetup As Action(Of mFrmLBCNT_OUT), ByVal objSteps As Action(Of clsScreen)) As clsScreen
+    Public Function fncRun(ByVal objSetup As Action(Of mFrmLBCNT_OUT), ByVal objSteps As Action(Of clsScreen), ByVal ParamArray objAnswers() As DialogResult) As clsScreen
 
         Dim objScreen As New clsScreen
+        For Each objAnswer In objAnswers
+            objScreen.Answers.Enqueue(objAnswer)
+        Next
         Dim objError As Exception = Nothing
         Dim objThread As New Threading.Thread(
             Sub()
