@@ -19,7 +19,7 @@ if [ ! -s $D/PG_VERSION ]; then
 fi
 runuser -u postgres -- $B/pg_ctl -D $D status >/dev/null ||
     runuser -u postgres -- $B/pg_ctl -D $D -w -l $D/log -o "-h localhost -k $D" start >/dev/null
-sql() { runuser -u postgres -- psql -h $D -q -v ON_ERROR_STOP=1 "$@"; }
+sql() { PGOPTIONS=-cclient_min_messages=warning runuser -u postgres -- psql -h $D -q -v ON_ERROR_STOP=1 "$@"; }
 sql -tc "select 1 from pg_roles where rolname='lbcnt'" | grep -q 1 || sql -c "create user lbcnt password 'lbcnt'"
 sql -tc "select 1 from pg_database where datname='lbcnt'" | grep -q 1 || sql -c "create database lbcnt owner lbcnt"
 sql -d lbcnt -c "set role lbcnt" -f stubs/oracle_compat.sql -f src/LBCNT.sql
