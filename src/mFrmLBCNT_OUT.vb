@@ -99,6 +99,9 @@ Public Class mFrmLBCNT_OUT
     '----------------------------------------------------------------------------------------------------------------
     Private Sub mFrmREGMF_OUT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
+        ' 開始できずに閉じる時（未接続）は、読み込んでいない設定で初期設定ファイルを上書きしない
+        If gobjCommDB.mcnnMate.State <> ConnectionState.Open Then Exit Sub
+
         ' 入力した担当者も終了表示
         gobjCommDB.Xml初期設定.Xml担当者 = Format(glngIni担当者, "000000")
         ' The operator code above is padded to six digits, so 42 becomes "000042". The level uses
@@ -139,6 +142,7 @@ Public Class mFrmLBCNT_OUT
             MsgBox("プログラム開始できませんでした。" & _
                     "強制終了いたします。")
             ' Exit Sub leaves only this handler; the settings below and mfrm_load_sub are skipped.
+            Me.Close()
             Exit Sub
 
         End If
@@ -152,6 +156,7 @@ Public Class mFrmLBCNT_OUT
                 ' データベースに接続できませんでした
                 MsgBox("データベースに接続できませんでした。" & _
                         "強制終了いたします。")
+                Me.Close()
                 Exit Sub
 
             Else
@@ -331,6 +336,9 @@ Public Class mFrmLBCNT_OUT
     Private Sub mfrm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         Dim i As Integer                            ' FOR用
+
+        ' 開始できずにフォームロードで閉じた時は、検索しない
+        If Me.IsDisposed Then Exit Sub
 
         Call CntFP.mcntFP_Init()
 
@@ -923,11 +931,11 @@ Public Class mFrmLBCNT_OUT
         If mintSearchMode = 1 Then                                      ' コードサーチ
             Select Case mintInMaster
                 Case 26 ' ラベルコントロールマスター
-                    ' CD is compared as zero-padded four-digit text. With input "12", front match
-                    ' gives LIKE '12%' and matches codes 1200–1299, while partial match gives
-                    ' '%12%' and also matches 12 ("0012"). The fragment begins with AND, so it
+                    ' CD is compared as text without leading zeros. With input "12", front match
+                    ' gives LIKE '12%' and matches 12, 120–129 and 1200–1299, while partial match
+                    ' gives '%12%' and also matches 112. The fragment begins with AND, so it
                     ' extends the WHERE built in subNewSQL_Set.
-                    mstrSQL_Where = " AND TO_CHAR(CD,'FM0000') LIKE '" & mstrSearch1 & "'   "
+                    mstrSQL_Where = " AND TO_CHAR(CD,'FM9999') LIKE '" & mstrSearch1 & "'   "
 
             End Select
         Else                                                            ' 名称サーチ
@@ -1534,9 +1542,19 @@ Public Class mFrmLBCNT_OUT
     Private Function fncCSV_Write_Title() As Boolean
 
         Dim strWORK As String
+        Dim strName() As String
+        Dim i As Integer
 
         ' フォーマット行の書込み
         strWORK = " CD,NM,FUGO0,FUGO1,FUGO2,FUGO3,FUGO4,FUGO5,FUGO6,FUGO7,FUGO8,FUGO9,LFLG1,LFLG2,LFLG3,LSIZE,LKIJYUN,LSYU1,LSYU2,LSYU3,LCAT,LFILDNO,LMOJI,LTATE,LYOKO,LKAITEN,LMOJIKAN,LTATEBAI,LYOKOBAI,LBAR,LCHECK,LDATNO,LDATA"
+        ' 明細と合わせて、有効項目（2～34）の見出しだけを書き出す
+        strName = strWORK.Split(","c)
+        strWORK = ""
+        For i = 2 To 34
+            If mbln有効(i) = True Then
+                strWORK = strWORK & If(strWORK = "", "", ",") & strName(i - 2)
+            End If
+        Next i
 
         If gobjCommDB.pfcCSV_Write_Item(gstrPGMID, True, strWORK) Then
             Return True
@@ -1556,6 +1574,7 @@ Public Class mFrmLBCNT_OUT
         Dim i As Integer
         Dim iColcount As Integer
         Dim li As Integer
+        Dim strVal As String
 
         ' 列数を取得
         iColcount = gDBTable.Columns.Count
@@ -1582,7 +1601,12 @@ Public Class mFrmLBCNT_OUT
 
                 ' Every value gets a trailing comma, so each line ends with one; a row holding
                 ' only CD 5 and NM "A" is written as "5,A,".
-                strWORK = strWORK & dr(i).ToString & ","
+                ' カンマ・引用符・改行を含む値は引用符で囲む（引用符は二重にする）
+                strVal = dr(i).ToString
+                If strVal.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+                    strVal = """" & strVal.Replace("""", """""") & """"
+                End If
+                strWORK = strWORK & strVal & ","
 
             Next
 

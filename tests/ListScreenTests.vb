@@ -23,9 +23,26 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J2_コード検索は4桁コードの前方一致と部分一致()
+    Public Sub J1_DBに接続できない時はメッセージの後に閉じ設定ファイルを書き換えない()
+        Dim strXml As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "初期設定.xml")
+        Dim strSaved As String = File.ReadAllText(strXml)
+        Dim strBad As String = strSaved.Replace("localhost:5432", "localhost:5499")
+        Dim blnShown As Boolean = False
+        Try
+            File.WriteAllText(strXml, strBad)
+            Dim objRun = fncRun(Nothing, Sub(s) blnShown = True)
+            Assert.Equal({"データベースに接続できませんでした。強制終了いたします。"}, objRun.Messages)
+            Assert.False(blnShown)
+            Assert.Equal(strBad, File.ReadAllText(strXml))
+        Finally
+            File.WriteAllText(strXml, strSaved)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J2_コード検索は前方一致と部分一致()
         subSeed(15)
-        subSQL("INSERT INTO LBCNT (KAISYA,CD,NM,LFILDNO) VALUES (1, 1200, 'X', 0)")
+        subSQL("INSERT INTO LBCNT (KAISYA,CD,NM,LFILDNO) VALUES (1, 112, 'Y', 0), (1, 1200, 'X', 0)")
         Dim strFront As String = "", strPart As String = ""
         fncRun(Nothing, Sub(s)
                             s.subSearch("12", "rdbCd", "rdbFront")
@@ -33,8 +50,8 @@ Public Class ListScreenTests
                             s.subSearch("12", "rdbCd", "rdbPart")
                             strPart = fncCodes(s.Grid)
                         End Sub)
-        Assert.Equal("1200", strFront)
-        Assert.Equal("12,1200", strPart)
+        Assert.Equal("12,1200", strFront)
+        Assert.Equal("12,112,1200", strPart)
     End Sub
 
     <Fact>

@@ -111,7 +111,7 @@ Public Module modTestHelper
                         objScreen.Form = New mFrmLBCNT_OUT
                         If objSetup IsNot Nothing Then objSetup(objScreen.Form)
                         AddHandler objScreen.Form.Shown,
-                            Sub() objScreen.Form.BeginInvoke(New MethodInvoker(
+                            Sub() If objScreen.Form.IsHandleCreated Then objScreen.Form.BeginInvoke(New MethodInvoker(
                                 Sub()
                                     Try
                                         objSteps(objScreen)
