@@ -32,6 +32,7 @@ Public Class RptLbcnt_Out
 
     Private mintMaxPage As Integer                      '総ページ数
     Private mbln1LinePrint As Boolean                   '改行出力判定
+    Private mDBTable As DataTable                       '出力データ（無い項目を空の列で補ったもの）
     Private mintPage As Integer                         '現在ページ数
 
 
@@ -373,6 +374,14 @@ Public Class RptLbcnt_Out
             .Add("LDATA")       'データ
         End With
 
+        ' 呼出し元が項目を絞った時も FetchData が全項目を読めるよう、無い項目を空の列で補う
+        mDBTable = gDBTable.Copy
+        For Each objField As DataDynamics.ActiveReports.Field In Me.Fields
+            If Not mDBTable.Columns.Contains(objField.Name) Then
+                mDBTable.Columns.Add(New DataColumn(objField.Name) With {.DefaultValue = ""})
+            End If
+        Next
+
         ' Resets page and line state at the start of each data pass.
         mintPage = 0
         mintGyo = 0
@@ -415,7 +424,7 @@ Public Class RptLbcnt_Out
         Else
 
             Dim objRow As DataRow
-            objRow = gDBTable.Rows(mintI)       'Fetch 対象行設定（mintI 行目）
+            objRow = mDBTable.Rows(mintI)       'Fetch 対象行設定（mintI 行目）
 
             'データの設定
             Fields("CD").Value = Format(objRow("CD"), "###0")                                 '地区コード
