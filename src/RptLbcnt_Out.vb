@@ -3,7 +3,7 @@ Imports System.Drawing.Printing
 Imports DataDynamics.ActiveReports
 
 ''' <summary>
-''' Report listing one row per area from gDBTable, with its symbols, flags and label layout
+''' Report listing one row per label code from gDBTable, with its symbols, flags and label layout
 ''' settings. Rows are pulled one at a time in FetchData rather than through a bound data source.
 ''' </summary>
 Public Class RptLbcnt_Out
@@ -18,7 +18,7 @@ Public Class RptLbcnt_Out
     ''' Counts Detail formats starting at 1, so the first row is odd and unshaded and the second
     ''' gets WhiteSmoke. It is set only here and in Detail_Format, not in DataInitialize.
     ''' </summary>
-    Dim i As Integer = 1
+    Dim mintDetailCnt As Integer = 1
 
     Private mintGyo As Integer
 
@@ -407,7 +407,7 @@ Public Class RptLbcnt_Out
     ''' Called once per record. Each call loads row mintI into the fields, or sets EOF when the rows
     ''' run out.
     ''' </summary>
-    Private Sub RptLbcnt_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptLbcnt_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         '２．データセットの設定
 
         Dim Row_Count As Integer        '　作成予定のデータセット部の行数
@@ -488,13 +488,13 @@ Public Class RptLbcnt_Out
         Me.Detail.AddBookmark("(" & Me.lblCD.Text & ")\(" & Me.lblNM.Text & ")")
 
         ' すべてのエンティティを現在の行と同色にする
-        If i Mod 2 = 0 Then
+        If mintDetailCnt Mod 2 = 0 Then
             Detail.BackColor = System.Drawing.Color.WhiteSmoke
         Else
             Detail.BackColor = System.Drawing.Color.Empty
         End If
 
-        i = i + 1
+        mintDetailCnt = mintDetailCnt + 1
 
 
     End Sub

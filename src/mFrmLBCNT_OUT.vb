@@ -97,7 +97,7 @@ Public Class mFrmLBCNT_OUT
     '----------------------------------------------------------------------------------------------------------------
     '　機能：　ユーザー設定をファイルに記録し、フォームのリソースを解放します
     '----------------------------------------------------------------------------------------------------------------
-    Private Sub mFrmREGMF_OUT_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub mfrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
         ' 開始できずに閉じる時（未接続）は、読み込んでいない設定で初期設定ファイルを上書きしない
         If gobjCommDB.mcnnMate.State <> ConnectionState.Open Then Exit Sub
@@ -755,9 +755,9 @@ Public Class mFrmLBCNT_OUT
     End Sub
 
     '****************************************************************************************************************************************************
-    'ラジオボタンの状態が変わったときの処理：rdbKana
+    'ラジオボタンの状態が変わったときの処理：rdbNm
     '****************************************************************************************************************************************************
-    Private Sub rdbKana_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdbNm.CheckedChanged
+    Private Sub rdbNm_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdbNm.CheckedChanged
         '検索方法（コードor名称）が変わった時の処理
         Call pnlCd_Kana_Ctrl()
         NnsTxtSearch.Focus()
@@ -1415,7 +1415,7 @@ Public Class mFrmLBCNT_OUT
     '****************************************************************************************************************************************************
     ' 行選択（戻る処理） commandbutton
     '****************************************************************************************************************************************************
-    Private Sub dgvSIRKRT_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
+    Private Sub dgvBody_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvBody.CellContentClick
 
         ' Only a click on the first column, the code, counts as a pick here; double click and
         ' Enter accept any cell.
