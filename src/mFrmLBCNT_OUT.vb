@@ -345,44 +345,44 @@ Public Class mFrmLBCNT_OUT
         ' 押下させるファンクションキー処理(-は同時に押下させない）
 
         CntFP.mcntFPintF_FUNC(0) = True
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F1"
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPintF_FUNC(F終了) = True
+        CntFP.mcntFPstrL_NAME(F終了) = "F1"
+        CntFP.mcntFPstrB_NAME(F終了) = "終了"
+        CntFP.mcntFPcolBColor(F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(F終了) = Color.Black
 
         ' F3 and F12 start off. subChangeState(1) turns F3 on after a successful search, and F12
         ' additionally needs mode 0.
-        CntFP.mcntFPintF_FUNC(3) = False
-        CntFP.mcntFPstrL_NAME(3) = "F3"
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
+        CntFP.mcntFPintF_FUNC(F中止) = False
+        CntFP.mcntFPstrL_NAME(F中止) = "F3"
+        CntFP.mcntFPstrB_NAME(F中止) = "中止"
+        CntFP.mcntFPcolBColor(F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(F中止) = Color.Red
 
-        CntFP.mcntFPintF_FUNC(5) = True
-        CntFP.mcntFPstrL_NAME(5) = "F5"
-        CntFP.mcntFPstrB_NAME(5) = "表示"
-        CntFP.mcntFPcolBColor(5) = Color.LightGray
-        CntFP.mcntFPcolFColor(5) = Color.Black
+        CntFP.mcntFPintF_FUNC(F印刷) = True
+        CntFP.mcntFPstrL_NAME(F印刷) = "F5"
+        CntFP.mcntFPstrB_NAME(F印刷) = "表示"
+        CntFP.mcntFPcolBColor(F印刷) = Color.LightGray
+        CntFP.mcntFPcolFColor(F印刷) = Color.Black
 
         'F6：即印刷
-        CntFP.mcntFPintF_FUNC(6) = True
-        CntFP.mcntFPstrL_NAME(6) = "F6"
-        CntFP.mcntFPstrB_NAME(6) = "即印字"
-        CntFP.mcntFPcolBColor(6) = Color.LightGray
-        CntFP.mcntFPcolFColor(6) = Color.Black
+        CntFP.mcntFPintF_FUNC(F即印刷) = True
+        CntFP.mcntFPstrL_NAME(F即印刷) = "F6"
+        CntFP.mcntFPstrB_NAME(F即印刷) = "即印字"
+        CntFP.mcntFPcolBColor(F即印刷) = Color.LightGray
+        CntFP.mcntFPcolFColor(F即印刷) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(7) = True 'F7
-        CntFP.mcntFPstrL_NAME(7) = "F7"
-        CntFP.mcntFPstrB_NAME(7) = "ＰＤＦ"
-        CntFP.mcntFPcolBColor(7) = Color.LightGray
-        CntFP.mcntFPcolFColor(7) = Color.Black
+        CntFP.mcntFPintF_FUNC(FＰＤＦ) = True 'F7
+        CntFP.mcntFPstrL_NAME(FＰＤＦ) = "F7"
+        CntFP.mcntFPstrB_NAME(FＰＤＦ) = "ＰＤＦ"
+        CntFP.mcntFPcolBColor(FＰＤＦ) = Color.LightGray
+        CntFP.mcntFPcolFColor(FＰＤＦ) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(8) = True 'F8
-        CntFP.mcntFPstrL_NAME(8) = "F8"
-        CntFP.mcntFPstrB_NAME(8) = "ＣＳＶ"
-        CntFP.mcntFPcolBColor(8) = Color.LightGray
-        CntFP.mcntFPcolFColor(8) = Color.Black
+        CntFP.mcntFPintF_FUNC(FＣＳＶ) = True 'F8
+        CntFP.mcntFPstrL_NAME(FＣＳＶ) = "F8"
+        CntFP.mcntFPstrB_NAME(FＣＳＶ) = "ＣＳＶ"
+        CntFP.mcntFPcolBColor(FＣＳＶ) = Color.LightGray
+        CntFP.mcntFPcolFColor(FＣＳＶ) = Color.Black
 
         CntFP.mcntFPintF_FUNC(F検索) = True
         CntFP.mcntFPstrL_NAME(F検索) = "F11"
@@ -819,7 +819,7 @@ Public Class mFrmLBCNT_OUT
 
         If mode = 0 Then
             dgvBody.Visible = False
-            Fkey(3) = False
+            Fkey(F中止) = False
             Fkey(F選択) = False
             rdbCd.Checked = True
             ' This runs after rdbCd.Checked, whose CheckedChanged handler selects partial match,
@@ -830,7 +830,7 @@ Public Class mFrmLBCNT_OUT
             NnsTxtSearch.Focus()
         Else
             dgvBody.Visible = True
-            Fkey(3) = True
+            Fkey(F中止) = True
             ' F12 is enabled only in mode 0, where a pick returns to the caller.
             If mintInMode = 0 Then
                 Fkey(F選択) = True
@@ -840,16 +840,16 @@ Public Class mFrmLBCNT_OUT
         ' 処理モードにより、表示を制御（ 0：データ検索・更新処理　1：一覧表示のみ ）
         If mbln有効(0) = False Then
             'フォームのファンクションキー及びボタンの設定
-            Fkey(5) = True          'F5は表示
-            Fkey(6) = True          'F6は即印刷
-            Fkey(7) = True          'F7はPDF
-            Fkey(8) = True          'F8はCSV
+            Fkey(F印刷) = True          'F5は表示
+            Fkey(F即印刷) = True          'F6は即印刷
+            Fkey(FＰＤＦ) = True          'F7はPDF
+            Fkey(FＣＳＶ) = True          'F8はCSV
 
         Else
-            Fkey(5) = False         'F5
-            Fkey(6) = False         'F6
-            Fkey(7) = False         'F7
-            Fkey(8) = False         'F8
+            Fkey(F印刷) = False         'F5
+            Fkey(F即印刷) = False         'F6
+            Fkey(FＰＤＦ) = False         'F7
+            Fkey(FＣＳＶ) = False         'F8
         End If
 
         'ファンクションキー表示有効無効
