@@ -410,13 +410,6 @@ Public Class RptLbcnt_Out
     Private Sub RptLbcnt_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
         '２．データセットの設定
 
-        Dim Row_Count As Integer        '　作成予定のデータセット部の行数
-        Dim col_Counter As Integer      '　すでにセットされているデータセット部の列数
-
-        'データテーブルに必要事項を読み込む
-        Row_Count = gDBTable.Columns.Count
-        col_Counter = 0
-
         ' Once mintI is past the last index, setting EOF ends the data. An empty table ends on the
         ' first call, so the report prints with no detail rows.
         If mintI > mintDitailMax - 1 Then

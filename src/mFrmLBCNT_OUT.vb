@@ -125,8 +125,6 @@ Public Class mFrmLBCNT_OUT
     '****************************************************************************************************************************************************
     Private Sub mfrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim i As Integer
-
         '----------------------------------------------------------------
         ' アプリケーションのパス取得（DB接続の為）
         '----------------------------------------------------------------
@@ -136,7 +134,7 @@ Public Class mFrmLBCNT_OUT
         '----------------------------------------------------------------
         ' 共通変数初期設定（ログファイル、メッセージファイル、コマンドパラメ解析）
         '----------------------------------------------------------------
-        If Not gobjCommDB.pfc共通開始((Nothing)) Then
+        If Not gobjCommDB.pfc共通開始(Nothing) Then
 
             ' プログラム開始できませんでした
             MsgBox("プログラム開始できませんでした。" & _
@@ -449,7 +447,7 @@ Public Class mFrmLBCNT_OUT
         If e.KeyCode >= System.Windows.Forms.Keys.F1 And e.KeyCode <= System.Windows.Forms.Keys.F24 Then
             ' Keys.F1 is 112 and Keys.F24 is 135, so subtracting 111 gives the key number 1–24.
             ' For example, F11 (122) becomes 11, which matches F検索.
-            Call Me.CntFP.cntFkey_Down_Chk(CInt(e.KeyCode - 111))
+            Call Me.CntFP.cntFkey_Down_Chk(e.KeyCode - 111)
         End If
 
     End Sub
@@ -501,12 +499,9 @@ Public Class mFrmLBCNT_OUT
 
             'プレビュー用処理
             If mdecRec_Cnt > 0 Then
-                Dim iRet As Integer
                 ' The preview opens only when the save dialog returns status 0; other statuses are
                 ' reported inside subPDFFile_Out.
-                iRet = subPDFFile_Out()
-
-                If iRet = 0 Then
+                If subPDFFile_Out() = 0 Then
                     gintPrintType = 3
                     My.Forms.mFrmRptPrint.ShowDialog()
                     My.Forms.mFrmRptPrint = Nothing
@@ -559,7 +554,6 @@ Public Class mFrmLBCNT_OUT
         ' ＣＳＶ書込み処理
         Call gobjCommDB.pfcCSV_Write_Main()
         ' ＣＳＶデータセット
-        Dim strFilename As String = gobjCommDB.mstrCSV_Write_File_Name
         Dim iStatus As Integer = gobjCommDB.mintCSV_Write_Status
         ' ＣＳＶ書込み結果
         Select Case iStatus
@@ -953,7 +947,6 @@ Public Class mFrmLBCNT_OUT
     '****************************************************************************************************************************************************
     Private Function fcGet_Exec() As Boolean
 
-        Dim mbln新規 As Boolean = False
         Me.Refresh()
 
         If gobjLbcnt.fncSQL_DataTable_EXEC(mstrSQL) = True Then
@@ -970,7 +963,7 @@ Public Class mFrmLBCNT_OUT
             End If
 
             ' 抽出結果を取得
-            mdecRec_Cnt = CDec(gDBTable.Rows.Count)
+            mdecRec_Cnt = gDBTable.Rows.Count
 
             ' Zero rows returns False. The grid stays hidden from the line above, and F12 is
             ' turned back off.
@@ -1028,7 +1021,6 @@ Public Class mFrmLBCNT_OUT
         Dim rc As Integer
 
         Dim dtCol_Text As New DataGridViewTextBoxColumn
-        Dim dcCol_Btn As New DataGridViewButtonColumn
 
 
         ' Removing from the end keeps the remaining indices valid while the collection shrinks.
@@ -1479,7 +1471,6 @@ Public Class mFrmLBCNT_OUT
         ' ＣＳＶ書込み処理
         Call gobjCommDB.pfcCSV_Write_Main()
         ' ＣＳＶデータセット
-        Dim strFilename As String = gobjCommDB.mstrCSV_Write_File_Name
         Dim iStatus As Integer = gobjCommDB.mintCSV_Write_Status
         ' ＣＳＶ書込み結果
         Select Case iStatus
