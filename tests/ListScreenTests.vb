@@ -8,7 +8,7 @@ Public Class ListScreenTests
     End Function
 
     <Fact>
-    Public Sub J1_起動で設定を読みDBを開き会社1の行が一覧表示される()
+    Public Sub 起動で設定を読みDBを開き会社1の行が一覧表示される()
         subSeed(3)
         Dim strTitle As String = "", strCodes As String = ""
         fncRun(Nothing, Sub(s)
@@ -23,7 +23,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J1_DBに接続できない時はメッセージの後に閉じ設定ファイルを書き換えない()
+    Public Sub DBに接続できない時はメッセージの後に閉じ設定ファイルを書き換えない()
         Dim strXml As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "初期設定.xml")
         Dim strSaved As String = File.ReadAllText(strXml)
         Dim strBad As String = strSaved.Replace("localhost:5432", "localhost:5499")
@@ -40,7 +40,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J2_コード検索は前方一致と部分一致()
+    Public Sub コード検索は前方一致と部分一致()
         subSeed(15)
         subSQL("INSERT INTO LBCNT (KAISYA,CD,NM,LFILDNO) VALUES (1, 112, 'Y', 0), (1, 1200, 'X', 0)")
         Dim strFront As String = "", strPart As String = ""
@@ -55,7 +55,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J3_名称検索は前方一致と部分一致で引用符も検索できる()
+    Public Sub 名称検索は前方一致と部分一致で引用符も検索できる()
         subSeed(12)
         subSQL("INSERT INTO LBCNT (KAISYA,CD,NM,LFILDNO) VALUES (1, 50, 'O''Brien', 0), (1, 51, 'XO''B', 0)")
         Dim strFront As String = "", strPart As String = "", strQuote As String = ""
@@ -73,7 +73,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J4_該当なしのメッセージと0のクリアと数字欄の英字拒否()
+    Public Sub 該当なしのメッセージと0のクリアと数字欄の英字拒否()
         subSeed(3)
         Dim blnGrid As Boolean = True
         Dim strZero As String = Nothing, strTyped As String = Nothing
@@ -98,7 +98,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J5_中止で条件が初期化され一覧が隠れF12が無効になる()
+    Public Sub 中止で条件が初期化され一覧が隠れF12が無効になる()
         subSeed(3)
         Dim blnGrid As Boolean = True, blnF12 As Boolean = True
         Dim strTexts As String = ""
@@ -116,7 +116,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J10_モード0の選択で結果を返して閉じる()
+    Public Sub モード0の選択で結果を返して閉じる()
         subSeed(3)
         Dim objPick As mFrmLBCNT_OUT = Nothing
         Dim blnOpen As Boolean = True
@@ -143,7 +143,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J10_一覧モードの選択では値を返し画面は開いたまま()
+    Public Sub 一覧モードの選択では値を返し画面は開いたまま()
         subSeed(3)
         Dim objPick As mFrmLBCNT_OUT = Nothing
         Dim blnOpen As Boolean = False
@@ -161,7 +161,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J11_終了で担当者とレベルと前回CSVフォルダを保存し接続を閉じる()
+    Public Sub 終了で担当者とレベルと前回CSVフォルダを保存し接続を閉じる()
         subSeed(1)
         Dim strXml As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "初期設定.xml")
         Dim strSaved As String = File.ReadAllText(strXml)
@@ -186,7 +186,7 @@ Public Class ListScreenTests
     End Sub
 
     <Fact>
-    Public Sub J12_1000件以上は警告しはいで表示いいえで初期化()
+    Public Sub 件数が1000以上なら警告しはいで表示いいえで初期化()
         subSeed(1000)
         Dim intYes As Integer, blnNo As Boolean = True
         Dim objYes = fncRun(Nothing, Sub(s) intYes = s.Grid.Rows.Count, DialogResult.Yes)
